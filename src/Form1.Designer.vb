@@ -253,7 +253,7 @@
         Me.Label16.Location = New System.Drawing.Point(8, 18)
         Me.Label16.Name = "Label16"
         Me.Label16.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label16.Size = New System.Drawing.Size(127, 10)
+        Me.Label16.Size = New System.Drawing.Size(127, 13)
         Me.Label16.TabIndex = 18
         '
         'Picture1

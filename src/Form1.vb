@@ -111,7 +111,7 @@ Friend Class Form1
         If manyuaru_sw = 1 Then
             manyuaru_sw = 0
             SV_MOUSE_PUSH = 0
-            Command4.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+            Command4.BackColor = System.Drawing.SystemColors.Control
             Command4.Text = "手動開始"
             Command2.Enabled = True
             Command4.Enabled = True
@@ -461,16 +461,12 @@ L1000:
         ' チャンネルを登録します
         System.Runtime.Remoting.Channels.ChannelServices.RegisterChannel(ch, False)
 
-        ' サービスクラスを登録します
         Dim name As String = GetType(ServiceClass).Name
-        System.Runtime.Remoting.RemotingConfiguration.RegisterWellKnownServiceType(GetType(ServiceClass), name, System.Runtime.Remoting.WellKnownObjectMode.SingleCall)
 
         ' サービスクラスを公開します
         ' （RremotingServices.Disconnectをするまでの間はオブジェクトはマーシャルされ続けられます）
         Dim obj As System.Runtime.Remoting.ObjRef = System.Runtime.Remoting.RemotingServices.Marshal(IpcServiceClass, name)
 
-        ' クライアントからの受信の為のスレッドなどが動き出します
-        ch.StartListening(Nothing)
         Label1.Text = Now().ToString & "IPC channel is ready to receive."
     End Sub
 
@@ -486,7 +482,7 @@ L1000:
         ' manual stop, nothing is sent to the rotator.
         If gs232b_sw = 1 Then
             Command2.Text = "自動追尾開始"
-            Command2.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+            Command2.BackColor = System.Drawing.SystemColors.Control
             Command2.Enabled = False
             gs232b_sw = 0
             Command2.Enabled = True
@@ -498,7 +494,7 @@ L1000:
         On Error GoTo L0
 
         Command4.Enabled = False
-        Command4.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+        Command4.BackColor = System.Drawing.SystemColors.Control
         Command2.BackColor = System.Drawing.Color.Lime
         GS232B_INIT()
         gs232b_sw = 1
@@ -630,7 +626,6 @@ L0:
         End If
 
         'キャリブレーション用
-        Form2.Label5.Text = ""
         If InStr(my_buf, "AZ=") > 0 And set_sw = 3 Then
             Form2.Label5.Text = Mid(my_buf, InStr(my_buf, "AZ="))
         End If
@@ -697,7 +692,7 @@ L_proc:
                     If manyuaru_sw = 1 Then
                         manyuaru_sw = 0
                         SV_MOUSE_PUSH = 0
-                        Command4.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+                        Command4.BackColor = System.Drawing.SystemColors.Control
                         Command4.Text = "手動開始"
                         Command2.Enabled = True
                         Command4.Enabled = True

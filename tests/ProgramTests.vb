@@ -1,0 +1,57 @@
+''' <summary>The jobs that end the program, run as the user runs it.</summary>
+Public Class ProgramTests
+    Implements IClassFixture(Of Desktop)
+
+    Private Const Title As String = "ＫＧＳ２３２Ｂ２　v2.00"
+    Private ReadOnly desktop As Desktop
+
+    Public Sub New(ByVal desktop As Desktop)
+        Me.desktop = desktop
+    End Sub
+
+    <Fact>
+    Public Sub SecondStart_ShowsMessageAndEnds_FirstKeepsRunning()
+        Dim folder As String = desktop.NewFolder("")
+        desktop.StartRotator(folder)
+        Dim first As Process = desktop.StartProgram(folder)
+        Assert.NotNull(desktop.WaitForWindow(Title))
+
+        Dim second As Process = desktop.StartProgram(folder)
+        Dim message As String = desktop.WaitForWindow("")
+        Assert.NotNull(message)
+        desktop.Close(message)
+        Assert.True(second.WaitForExit(10000))
+        Assert.False(first.HasExited)
+        Assert.Single(desktop.Windows(Title))
+    End Sub
+
+    <Fact>
+    Public Sub PortThatCannotOpen_ShowsMessageAndEnds()
+        Dim folder As String = desktop.NewFolder("[GS232B]" & vbLf & "PORT=COM3" & vbLf)
+        Dim program As Process = desktop.StartProgram(folder)
+        Dim message As String = desktop.WaitForWindow("kgs232b2")
+        Assert.NotNull(message)
+        Assert.False(program.HasExited)
+        desktop.Close(message)
+        Assert.True(program.WaitForExit(10000))
+    End Sub
+
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub Exit_SavesPositionAndTarget(ByVal byButton As Boolean)
+        Dim folder As String = desktop.NewFolder("[EISEI]" & vbLf & "SAT=1" & vbLf)
+        desktop.StartRotator(folder)
+        Dim program As Process = desktop.StartProgram(folder)
+        Dim window As String = desktop.WaitForWindow(Title)
+        If byButton Then
+            desktop.Click("終了")
+        Else
+            desktop.Close(window)
+        End If
+        Assert.True(program.WaitForExit(15000))
+        Dim ini As String = IO.File.ReadAllText(IO.Path.Combine(folder, "kgs232b.ini"))
+        Assert.Matches("\[WIN_POSITION\]\s+GS232B_TOP_LEFT=\d+:\d+\s", ini)
+        Assert.Matches("\[EISEI\]\s+SAT=1\s", ini)
+    End Sub
+End Class
