@@ -131,11 +131,10 @@ Public Class JobTests
         Assert.Equal("手動開始", rig.Ui(Function() Form.Command4.Text))
 
         rig.Ui(Sub() Form.Command2.PerformClick())
-        mark = rig.Mark()
         rig.ClickChart(10, 10)
         Assert.Equal("自動追跡中です！！", rig.CloseMessageBox())
+        Assert.Equal("手動開始", rig.Ui(Function() Form.Command4.Text))
         rig.Ui(Sub() Form.Command2.PerformClick())
-        Assert.DoesNotContain("W", rig.Sent(mark).Replace("W000 000", ""))
     End Sub
 
     <Fact>

@@ -44,6 +44,7 @@ Public Class ProgramTests
         desktop.StartRotator(folder)
         Dim program As Process = desktop.StartProgram(folder)
         Dim window As String = desktop.WaitForWindow(Title)
+        desktop.Click("人工衛星")
         If byButton Then
             desktop.Click("終了")
         Else
@@ -52,6 +53,6 @@ Public Class ProgramTests
         Assert.True(program.WaitForExit(15000))
         Dim ini As String = IO.File.ReadAllText(IO.Path.Combine(folder, "kgs232b.ini"))
         Assert.Matches("\[WIN_POSITION\]\s+GS232B_TOP_LEFT=\d+:\d+\s", ini)
-        Assert.Matches("\[EISEI\]\s+SAT=1\s", ini)
+        Assert.Matches("\[EISEI\]\s+SAT=0\s", ini)
     End Sub
 End Class
