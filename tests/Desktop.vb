@@ -8,6 +8,7 @@ Public Class Desktop
 
     Public Const Display As String = ":97"
     Private ReadOnly started As New List(Of Process)
+    Private ReadOnly folders As New List(Of String)
 
     Public Sub New()
         started.Add(Start("Xvfb", Display & " -screen 0 1024x768x24 -nolisten tcp"))
@@ -34,6 +35,7 @@ Public Class Desktop
     Public Function NewFolder(ByVal ini As String) As String
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
         IO.Directory.CreateDirectory(folder)
+        folders.Add(folder)
         For Each file As String In IO.Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory)
             IO.File.Copy(file, IO.Path.Combine(folder, IO.Path.GetFileName(file)))
         Next
@@ -91,6 +93,9 @@ Public Class Desktop
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each running As Process In started
             If Not running.HasExited Then running.Kill()
+        Next
+        For Each folder As String In folders
+            IO.Directory.Delete(folder, True)
         Next
     End Sub
 End Class
