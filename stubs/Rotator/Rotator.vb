@@ -49,10 +49,12 @@ Module Rotator
             Case "P45"
                 Return "mode 450"
             Case Else
-                Dim angles As String() = command.Substring(Math.Min(1, command.Length)).Split(" "c)
-                If command.StartsWith("W") AndAlso angles.Length = 2 Then
-                    target_az = Val(angles(0))
-                    target_el = Val(angles(1))
+                If command.StartsWith("W") Then
+                    Dim angles As String() = command.Substring(1).Split(" "c)
+                    If angles.Length = 2 Then
+                        target_az = Val(angles(0))
+                        target_el = Val(angles(1))
+                    End If
                 End If
         End Select
         Return Nothing
