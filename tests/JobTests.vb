@@ -91,9 +91,9 @@ Public Class JobTests
 
     <Fact>
     Public Sub ManualPointing_SendsClickedPoint_EndsOnArrival()
-        Dim reply As String = Position()
-        Dim az As Double = CDbl(reply.Substring(3, 3))
-        Dim el As Double = CDbl(reply.Substring(10, 3))
+        Position()
+        Dim az As Double = CDbl(Rig.Field(Form, "AZ"))
+        Dim el As Double = CDbl(Rig.Field(Form, "EL"))
         az = If(az > 350, az - 4, az + 4)
         el = If(el > 80, el - 4, el + 4)
         Dim centre As Double = rig.Ui(Function() Form.Picture1.Width) / 2
