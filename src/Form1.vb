@@ -229,6 +229,7 @@ Friend Class Form1
         g2.FillEllipse(myBrush2, uX, uY, 5, 5)
         myBrush.Dispose()
         myBrush2.Dispose()
+        g2.Dispose()
 
         sv_m_hkaku = h_kakudo(SV_MOUSE_X, SV_MOUSE_Y)
 
@@ -682,13 +683,13 @@ L_proc:
         If h_st <= 0 Then
             h_st = h_st + 360
         End If
-        If h_ed <= 0 Then
-            h_ed = h_ed + 360
+        If h_ed >= 360 Then
+            h_ed = h_ed - 360
         End If
 
-        If h_st <= Int(sv_m_hkaku) And Int(sv_m_hkaku) <= 360 Then
-            If h_ed >= Int(sv_m_hkaku) And Int(sv_m_hkaku) >= 0 Then
-                If v_st <= Int(sv_m_vkaku) And Int(sv_m_vkaku) <= v_ed Then
+        If h_st <= Int(sv_m_hkaku) And Int(sv_m_hkaku) <= 360 Or h_st > h_ed And Int(sv_m_hkaku) <= h_ed Then
+            If h_ed >= Int(sv_m_hkaku) And Int(sv_m_hkaku) >= 0 Or h_st > h_ed And h_st <= Int(sv_m_hkaku) Then
+                If v_st <= System.Math.Max(Int(sv_m_vkaku), 0) And System.Math.Max(Int(sv_m_vkaku), 0) <= v_ed Then
                     If manyuaru_sw = 1 Then
                         manyuaru_sw = 0
                         SV_MOUSE_PUSH = 0
@@ -893,6 +894,7 @@ L_proc:
         g.DrawEllipse(buf_pen, uX, uY, CSng(hosei_x / 3 * 2), CSng(hosei_x / 3 * 2))
 
         buf_pen.Dispose()
+        g.Dispose()
         '手動追尾座標表示
         manyuaru_set()
         '衛星位置表示
@@ -937,6 +939,7 @@ L_proc:
             myBrush.Dispose()
             myBrush2.Dispose()
         End If
+        g2.Dispose()
     End Sub
 
     ''' <summary>
@@ -1016,6 +1019,7 @@ L_proc:
             myBrush.Dispose()
             myBrush2.Dispose()
         End If
+        g2.Dispose()
     End Sub
 
     Private Sub eisei_disp()
@@ -1063,6 +1067,7 @@ L_proc:
             myBrush.Dispose()
             myBrush2.Dispose()
         End If
+        g2.Dispose()
     End Sub
 
     ''' <summary>
@@ -1110,6 +1115,7 @@ L_proc:
             myBrush.Dispose()
             myBrush2.Dispose()
         End If
+        g2.Dispose()
     End Sub
 
 

@@ -63,19 +63,19 @@ Module Module1
 	End Sub
 
 	Public Function WaitTimer(ByRef sc As Single) As Double
-		Dim StatTime As Single
+		Dim StatTime As Double
 		StatTime = Microsoft.VisualBasic.DateAndTime.Timer
 		' Timer counts seconds since midnight. DoEvents keeps the form responsive while waiting.
-		Do Until Microsoft.VisualBasic.DateAndTime.Timer > StatTime + sc
+		Do Until (Microsoft.VisualBasic.DateAndTime.Timer - StatTime + 86400) Mod 86400 > sc
 			System.Windows.Forms.Application.DoEvents()
 		Loop
 		WaitTimer = Microsoft.VisualBasic.DateAndTime.Timer
 	End Function
 
 	Public Function WaitTimer1(ByRef sc As Single) As Double
-		Dim StatTime As Single
+		Dim StatTime As Double
 		StatTime = Microsoft.VisualBasic.DateAndTime.Timer
-		Do Until Microsoft.VisualBasic.DateAndTime.Timer > StatTime + sc
+		Do Until (Microsoft.VisualBasic.DateAndTime.Timer - StatTime + 86400) Mod 86400 > sc
 		Loop
 		WaitTimer1 = Microsoft.VisualBasic.DateAndTime.Timer
 	End Function
@@ -230,6 +230,7 @@ Rti_SET_ERR:
 		g = AutoGraphics(My.Forms.Form1.Picture1)
 		' Color.Empty has alpha 0, so the image is cleared to transparent.
 		g.Clear(System.Drawing.Color.Empty)
+		g.Dispose()
 
 	End Sub
 

@@ -17,8 +17,14 @@ Public Class Desktop
         Threading.Thread.Sleep(1000)
     End Sub
 
-    Public Shared Function Start(ByVal file As String, ByVal arguments As String, Optional ByVal folder As String = Nothing, Optional ByVal screen As String = Nothing) As Process
+    ''' <summary>With fakeTime, the process runs under libfaketime, with that as its FAKETIME.</summary>
+    Public Shared Function Start(ByVal file As String, ByVal arguments As String, Optional ByVal folder As String = Nothing, Optional ByVal screen As String = Nothing, Optional ByVal fakeTime As String = Nothing) As Process
         Dim info As New ProcessStartInfo(file, arguments)
+        If fakeTime IsNot Nothing Then
+            info.EnvironmentVariables("LD_PRELOAD") = "/usr/lib/x86_64-linux-gnu/faketime/libfaketimeMT.so.1"
+            info.EnvironmentVariables("FAKETIME") = fakeTime
+            info.EnvironmentVariables("FAKETIME_DONT_FAKE_MONOTONIC") = "1"
+        End If
         info.UseShellExecute = False
         info.RedirectStandardError = True
         info.RedirectStandardOutput = True
@@ -51,8 +57,8 @@ Public Class Desktop
         Return started.Last()
     End Function
 
-    Public Function StartProgram(ByVal folder As String) As Process
-        started.Add(Start(IO.Path.Combine(folder, "kgs232b2"), "kgs232b2.exe", folder, Display))
+    Public Function StartProgram(ByVal folder As String, Optional ByVal fakeTime As String = Nothing) As Process
+        started.Add(Start(IO.Path.Combine(folder, "kgs232b2"), "kgs232b2.exe", folder, Display, fakeTime))
         Return started.Last()
     End Function
 
@@ -83,16 +89,35 @@ Public Class Desktop
         Run("wmctrl", "-i -c " & id)
     End Sub
 
+    ''' <summary>The texts of the windows and controls.</summary>
+    Public Function Names() As String()
+        Return Run("xdotool", "search --name . getwindowname %@")
+    End Function
+
     ''' <summary>Clicks the control whose text is name.</summary>
     Public Sub Click(ByVal name As String)
         Dim ids As String() = Run("xdotool", "search --name .")
-        Dim names As String() = Run("xdotool", "search --name . getwindowname %@")
-        Run("xdotool", "mousemove --window " & ids(Array.IndexOf(names, name)) & " 5 5 click 1")
+        Run("xdotool", "mousemove --window " & ids(Array.IndexOf(Names(), name)) & " 5 5 click 1")
     End Sub
+
+    ''' <summary>
+    ''' Starts the program in folder with a clock that runs at rate and, 8 s after the start, shows
+    ''' seconds before midnight, and then clicks the control whose text is name.
+    ''' </summary>
+    Public Function ClickBeforeMidnight(ByVal folder As String, ByVal name As String, ByVal seconds As Double, ByVal rate As Double) As Process
+        Dim launched As DateTime = DateTime.Now
+        Dim startAt As DateTime = DateTime.Today.AddDays(1).AddSeconds(-seconds - 8 * rate)
+        Dim program As Process = StartProgram(folder, startAt.ToString("@yyyy-MM-dd HH:mm:ss.fff x", Globalization.CultureInfo.InvariantCulture) & rate)
+        WaitForWindow(ProgramTests.Title)
+        Threading.Thread.Sleep(launched.AddSeconds(8) - DateTime.Now)
+        Click(name)
+        Return program
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each running As Process In started
             If Not running.HasExited Then running.Kill()
+            running.WaitForExit()
         Next
         For Each folder As String In folders
             IO.Directory.Delete(folder, True)

@@ -2,7 +2,7 @@
 Public Class ProgramTests
     Implements IClassFixture(Of Desktop)
 
-    Private Const Title As String = "ＫＧＳ２３２Ｂ２　v2.00"
+    Public Const Title As String = "ＫＧＳ２３２Ｂ２　v2.00"
     Private ReadOnly desktop As Desktop
 
     Public Sub New(ByVal desktop As Desktop)
@@ -23,6 +23,9 @@ Public Class ProgramTests
         Assert.True(second.WaitForExit(10000))
         Assert.False(first.HasExited)
         Assert.Single(desktop.Windows(Title))
+        ' Ends the first, so that the programs of the tests that follow are not second starts
+        first.Kill()
+        first.WaitForExit()
     End Sub
 
     <Fact>
@@ -54,5 +57,23 @@ Public Class ProgramTests
         Dim ini As String = IO.File.ReadAllText(IO.Path.Combine(folder, "kgs232b.ini"))
         Assert.Matches("\[WIN_POSITION\]\s+GS232B_TOP_LEFT=\d+:\d+\s", ini)
         Assert.Matches("\[EISEI\]\s+SAT=0\s", ini)
+    End Sub
+
+    ''' <summary>The waits before each command and at exit run across midnight, when Timer starts from 0 again.</summary>
+    <Fact>
+    Public Sub TrackingStartedJustBeforeMidnight_Starts()
+        Dim folder As String = desktop.NewFolder("")
+        desktop.StartRotator(folder)
+        desktop.ClickBeforeMidnight(folder, "自動追尾開始", 0.07, 0.1)
+        Assert.True(Rig.WaitFor(Function() desktop.Names().Contains("自動追尾終了")))
+    End Sub
+
+    <Fact>
+    Public Sub ExitJustBeforeMidnight_Ends()
+        Dim folder As String = desktop.NewFolder("")
+        desktop.StartRotator(folder)
+        Dim program As Process = desktop.ClickBeforeMidnight(folder, "終了", 1, 1)
+        Assert.True(program.WaitForExit(15000))
+        Assert.Equal(0, program.ExitCode)
     End Sub
 End Class

@@ -78,16 +78,20 @@ Public Class RuleTests
     End Sub
 
     <Theory>
-    <InlineData(101.4, 29.6, True)>
-    <InlineData(98, 32, True)>
-    <InlineData(103, 30, False)>
-    <InlineData(97, 30, False)>
-    <InlineData(100, 33, False)>
-    <InlineData(100, 27, False)>
-    Public Sub ManualMode_EndsWithinTwoDegrees(ByVal target_az As Double, ByVal target_el As Double, ByVal ends As Boolean)
+    <InlineData(100, 101.4, 29.6, True)>
+    <InlineData(100, 98, 32, True)>
+    <InlineData(100, 103, 30, False)>
+    <InlineData(100, 97, 30, False)>
+    <InlineData(100, 100, 33, False)>
+    <InlineData(100, 100, 27, False)>
+    <InlineData(0, 0, 30, True)>
+    <InlineData(1, 359, 30, True)>
+    <InlineData(359, 1, 30, True)>
+    <InlineData(0, 180, 30, False)>
+    Public Sub ManualMode_EndsWithinTwoDegrees(ByVal az As Double, ByVal target_az As Double, ByVal target_el As Double, ByVal ends As Boolean)
         Dim form As kgs232b2.Form1 = NewForm()
         Rig.SetField(form, "manyuaru_sw", CShort(1))
-        Rig.SetField(form, "AZ", 100.0)
+        Rig.SetField(form, "AZ", az)
         Rig.SetField(form, "EL", 30.0)
         Rig.SetField(form, "sv_m_hkaku", target_az)
         Rig.SetField(form, "sv_m_vkaku", target_el)
