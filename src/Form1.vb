@@ -360,10 +360,10 @@ L1000:
         End If
 
         '前回終了位置
-        s_SECTION = "GS232B_TOP_LEFT"
-        s_key = "WIN_POSITION"
+        s_key = "GS232B_TOP_LEFT"
+        s_SECTION = "WIN_POSITION"
         s_file = My.Application.Info.DirectoryPath + "\kgs232b.ini"
-        GS232B_TOP_LEFT = GetINIValue(s_SECTION, s_key, s_file)
+        GS232B_TOP_LEFT = GetINIValue(s_key, s_SECTION, s_file)
         If GS232B_TOP_LEFT = "ERROR" Then
             GS232B_TOP_LEFT = "0:0"
         End If
@@ -374,38 +374,38 @@ L1000:
 
         DDE_INIT_KSAT()
 
-        s_SECTION = "HKITEN"
-        s_key = "HOUI"
+        s_key = "HKITEN"
+        s_SECTION = "HOUI"
         s_file = My.Application.Info.DirectoryPath + "\kgs232b.ini"
-        hkiten = GetINIValue(s_SECTION, s_key, s_file)
+        hkiten = GetINIValue(s_key, s_SECTION, s_file)
 
         If hkiten = "ERROR" Then
             hkiten = "0"
         End If
 
 
-        s_SECTION = "PORT"
-        s_key = "GS232B"
+        s_key = "PORT"
+        s_SECTION = "GS232B"
         s_file = My.Application.Info.DirectoryPath + "\kgs232b.ini"
-        gs232b_PORT = GetINIValue(s_SECTION, s_key, s_file)
+        gs232b_PORT = GetINIValue(s_key, s_SECTION, s_file)
         If gs232b_PORT = "ERROR" Then
             gs232b_PORT = "COM1"
         End If
 
-        s_SECTION = "TIMER"
-        s_key = "GS232B"
+        s_key = "TIMER"
+        s_SECTION = "GS232B"
         s_file = My.Application.Info.DirectoryPath + "\kgs232b.ini"
-        gs232b_TIMER = GetINIValue(s_SECTION, s_key, s_file)
+        gs232b_TIMER = GetINIValue(s_key, s_SECTION, s_file)
         If gs232b_TIMER = "ERROR" Then
             gs232b_TIMER = "1"
         End If
         ' The INI value is in seconds: "1" gives 1000 ms and "0.5" gives 500 ms.
         Timer1.Interval = Val(gs232b_TIMER) * 1000
 
-        s_SECTION = "SAT"
-        s_key = "EISEI"
+        s_key = "SAT"
+        s_SECTION = "EISEI"
         s_file = My.Application.Info.DirectoryPath + "\kgs232b.ini"
-        gs232b_SAT = GetINIValue(s_SECTION, s_key, s_file)
+        gs232b_SAT = GetINIValue(s_key, s_SECTION, s_file)
         If gs232b_SAT = "ERROR" Then
             gs232b_SAT = "0"
         End If
