@@ -173,12 +173,8 @@ Friend Class Form1
     End Sub
 
     Private Sub Picture1_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Picture1.MouseDown
-        Dim Button As Short = eventArgs.Button \ &H100000
-        Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
         Dim X As Single = eventArgs.X
         Dim Y As Single = eventArgs.Y
-        Dim M_DAT0 As Double
-        Dim M_DAT1 As Double
 
         Dim uX, uY As Single
         Dim p3, p4 As Single
@@ -192,9 +188,6 @@ Friend Class Form1
         If set_sw = 99 Then
             Exit Sub
         End If
-        M_DAT0 = X
-        M_DAT1 = Y
-
         ' Both centre coordinates come from Width, so the chart must stay square (180 × 180 in the
         ' designer).
         stpoint_x = Picture1.Width / 2
@@ -285,9 +278,7 @@ L1000:
     ''' </summary>
     Private Function v_kakudo(ByRef x As Double, ByRef y As Double) As Double
         Dim hosei_x As Double
-        Dim pi As Double
         hosei_x = Picture1.Width / 2
-        pi = 3.14159265358
         If x <= stpoint_x And y <= stpoint_y Then '第一象限
             v_kakudo = 90 - (System.Math.Sqrt((stpoint_x - x) * (stpoint_x - x) + (stpoint_y - y) * (stpoint_y - y)) * 90 / hosei_x)
             Exit Function
@@ -466,16 +457,13 @@ L1000:
 
         ' サービスクラスを公開します
         ' （RremotingServices.Disconnectをするまでの間はオブジェクトはマーシャルされ続けられます）
-        Dim obj As System.Runtime.Remoting.ObjRef = System.Runtime.Remoting.RemotingServices.Marshal(IpcServiceClass, name)
+        System.Runtime.Remoting.RemotingServices.Marshal(IpcServiceClass, name)
 
         Label1.Text = Now().ToString & "IPC channel is ready to receive."
     End Sub
 
     Private Sub final_proc()
-        Dim OPT_int As Integer 'オプション数
-        Dim r_lng As Integer
-        OPT_int = 2
-        r_lng = WinHelpByStr(Me.Handle.ToInt32, "VBdeIE.hlp", OPT_int, "")
+        Call WinHelpByStr(Me.Handle.ToInt32, "VBdeIE.hlp", HELP_QUIT, "")
     End Sub
 
     Public Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
@@ -581,7 +569,6 @@ L0:
         On Error GoTo L_proc 'エラートラップ
 
         Dim my_com As Short
-        Dim SM1INbytes As Object
         Dim cntj As Short
         Dim my_buf As String
         Dim tmpdata() As Byte
@@ -593,8 +580,7 @@ L0:
         ' Input is read.
         my_com = MSComm1.InBufferCount
 
-        SM1INbytes = MSComm1.Input
-        tmpdata = SM1INbytes
+        tmpdata = MSComm1.Input
 
 
         If my_com <= 0 Then Exit Sub

@@ -57,9 +57,8 @@ Module Module1
 
 	''ＷＡＶＥファイルの再生
 	Public Sub WavePlay(ByRef FileName As String)
-		Dim playRes As Short
 		' Flag 1 plays asynchronously, so this returns before the sound ends.
-		playRes = sndPlaySound(FileName, 1)
+		Call sndPlaySound(FileName, 1)
 	End Sub
 
 	Public Function WaitTimer(ByRef sc As Single) As Double
