@@ -188,19 +188,15 @@ Module Module1
 		For i = 0 To max_dat - 1
 			'文字列をHEXコードに変換する。
 
-			Dim tmp_dat As String
 			Dim hex_dat As Byte
-			tmp_dat = save_dat
 
 			' HEXCNV reads only the first two characters, so the whole remaining string can be
 			' passed.
-			Call HEXCNV(tmp_dat, hex_dat)
-			Dim ErrorStr As Byte()
-			ReDim ErrorStr(0)
-			ErrorStr(0) = hex_dat
-			Dim SendByte As Object
+			Call HEXCNV(save_dat, hex_dat)
+			Dim SendByte As Byte()
+			ReDim SendByte(0)
+			SendByte(0) = hex_dat
 			' Each byte goes out as its own one-element array.
-			SendByte = VB6.CopyArray(ErrorStr)
 			My.Forms.Form1.MSComm1.Output = SendByte
 			'次のポインタにする。
 			save_dat = Mid(save_dat, 3)

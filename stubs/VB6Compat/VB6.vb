@@ -26,10 +26,6 @@ Namespace Global.Microsoft.VisualBasic.Compatibility.VB6
     End Class
 
     Public Module Support
-        Public Function CopyArray(ByVal source As System.Array) As System.Array
-            Return DirectCast(source.Clone(), System.Array)
-        End Function
-
         Public Function Format(ByVal expression As Object, Optional ByVal style As String = "") As String
             Return Global.Microsoft.VisualBasic.Strings.Format(expression, style)
         End Function
