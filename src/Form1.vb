@@ -176,7 +176,6 @@ Friend Class Form1
         Dim X As Single = eventArgs.X
         Dim Y As Single = eventArgs.Y
 
-        Dim uX, uY As Single
         Dim p3, p4 As Single
         Dim s3, s4 As Single
         Dim g2 As System.Drawing.Graphics
@@ -209,17 +208,13 @@ Friend Class Form1
 
         p3 = SV_MOUSE_X - 3.5
         p4 = SV_MOUSE_Y - 3.5
-        uX = CSng(p3)
-        uY = CSng(p4)
-        g2.FillEllipse(myBrush, uX, uY, 7, 7)
+        g2.FillEllipse(myBrush, p3, p4, 7, 7)
 
         myBrush2 = New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(255, 255, 0))
 
         s3 = SV_MOUSE_X - 2.5
         s4 = SV_MOUSE_Y - 2.5
-        uX = CSng(s3)
-        uY = CSng(s4)
-        g2.FillEllipse(myBrush2, uX, uY, 5, 5)
+        g2.FillEllipse(myBrush2, s3, s4, 5, 5)
         myBrush.Dispose()
         myBrush2.Dispose()
         g2.Dispose()
@@ -841,8 +836,6 @@ L_proc:
         Dim p4 As Single
         Dim s3 As Single
         Dim s4 As Single
-        Dim uX As Single
-        Dim uY As Single
         g = AutoGraphics(Picture1)
         Picture1_Cls()
 
@@ -865,19 +858,13 @@ L_proc:
         y = Picture1.Height / 2
         s3 = x - hosei_x
         s4 = y - hosei_x
-        uX = CSng(s3)
-        uY = CSng(s4)
-        g.DrawEllipse(buf_pen, uX, uY, CSng(hosei_x * 2), CSng(hosei_x * 2))
+        g.DrawEllipse(buf_pen, s3, s4, CSng(hosei_x * 2), CSng(hosei_x * 2))
         s3 = x - hosei_x * 2 / 3
         s4 = y - hosei_x * 2 / 3
-        uX = CSng(s3)
-        uY = CSng(s4)
-        g.DrawEllipse(buf_pen, uX, uY, CSng(hosei_x * 2 / 3 * 2), CSng(hosei_x * 2 / 3 * 2))
+        g.DrawEllipse(buf_pen, s3, s4, CSng(hosei_x * 2 / 3 * 2), CSng(hosei_x * 2 / 3 * 2))
         s3 = x - hosei_x / 3
         s4 = y - hosei_x / 3
-        uX = CSng(s3)
-        uY = CSng(s4)
-        g.DrawEllipse(buf_pen, uX, uY, CSng(hosei_x / 3 * 2), CSng(hosei_x / 3 * 2))
+        g.DrawEllipse(buf_pen, s3, s4, CSng(hosei_x / 3 * 2), CSng(hosei_x / 3 * 2))
 
         buf_pen.Dispose()
         g.Dispose()
@@ -899,8 +886,6 @@ L_proc:
         Dim myBrush2 As System.Drawing.SolidBrush
         Dim s3 As Single
         Dim s4 As Single
-        Dim uX As Single
-        Dim uY As Single
 
         Dim g2 As System.Drawing.Graphics
 
@@ -911,16 +896,12 @@ L_proc:
 
             s3 = SV_MOUSE_X - 3.5
             s4 = SV_MOUSE_Y - 3.5
-            uX = CSng(s3)
-            uY = CSng(s4)
-            g2.FillEllipse(myBrush, uX, uY, 7, 7)
+            g2.FillEllipse(myBrush, s3, s4, 7, 7)
 
             myBrush2 = New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(255, 255, 0))
             s3 = SV_MOUSE_X - 2.5
             s4 = SV_MOUSE_Y - 2.5
-            uX = CSng(s3)
-            uY = CSng(s4)
-            g2.FillEllipse(myBrush2, uX, uY, 5, 5)
+            g2.FillEllipse(myBrush2, s3, s4, 5, 5)
 
             myBrush.Dispose()
             myBrush2.Dispose()
@@ -952,8 +933,6 @@ L_proc:
         Dim p4 As Single
         Dim s3 As Single
         Dim s4 As Single
-        Dim uX As Single
-        Dim uY As Single
 
         If EL < 0 Then
             c_el = 0
@@ -991,16 +970,12 @@ L_proc:
 
             s3 = Picture1.Width / 2 + tmp - 3.5
             s4 = Picture1.Height / 2 - tmp2 - 3.5
-            uX = CSng(s3)
-            uY = CSng(s4)
-            g2.FillEllipse(myBrush, uX, uY, 7, 7)
+            g2.FillEllipse(myBrush, s3, s4, 7, 7)
 
             myBrush2 = New System.Drawing.SolidBrush(System.Drawing.Color.Red)
             s3 = Picture1.Width / 2 + tmp - 2.5
             s4 = Picture1.Height / 2 - tmp2 - 2.5
-            uX = CSng(s3)
-            uY = CSng(s4)
-            g2.FillEllipse(myBrush2, uX, uY, 5, 5)
+            g2.FillEllipse(myBrush2, s3, s4, 5, 5)
 
             myBrush.Dispose()
             myBrush2.Dispose()
@@ -1020,8 +995,6 @@ L_proc:
         Dim s_kirin As Double '--------半径
         Dim s3 As Single
         Dim s4 As Single
-        Dim uX As Single
-        Dim uY As Single
 
         g2 = AutoGraphics(Picture1)
         'ラジアン計算
@@ -1039,16 +1012,12 @@ L_proc:
 
             s3 = Picture1.Width / 2 + tmp - 3.5
             s4 = Picture1.Height / 2 - tmp2 - 3.5
-            uX = CSng(s3)
-            uY = CSng(s4)
-            g2.FillEllipse(myBrush, uX, uY, 7, 7)
+            g2.FillEllipse(myBrush, s3, s4, 7, 7)
 
             myBrush2 = New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(0, 255, 0))
             s3 = Picture1.Width / 2 + tmp - 2.5
             s4 = Picture1.Height / 2 - tmp2 - 2.5
-            uX = CSng(s3)
-            uY = CSng(s4)
-            g2.FillEllipse(myBrush2, uX, uY, 5, 5)
+            g2.FillEllipse(myBrush2, s3, s4, 5, 5)
 
             myBrush.Dispose()
             myBrush2.Dispose()
@@ -1071,8 +1040,6 @@ L_proc:
         Dim s_kirin As Double '半径
         Dim s3 As Single
         Dim s4 As Single
-        Dim uX As Single
-        Dim uY As Single
 
         g2 = AutoGraphics(Picture1)
         'ラジアン計算
@@ -1087,16 +1054,12 @@ L_proc:
 
             s3 = Picture1.Width / 2 + tmp - 3.5
             s4 = Picture1.Height / 2 - tmp2 - 3.5
-            uX = CSng(s3)
-            uY = CSng(s4)
-            g2.FillEllipse(myBrush, uX, uY, 7, 7)
+            g2.FillEllipse(myBrush, s3, s4, 7, 7)
 
             myBrush2 = New System.Drawing.SolidBrush(System.Drawing.Color.Yellow)
             s3 = Picture1.Width / 2 + tmp - 2.5
             s4 = Picture1.Height / 2 - tmp2 - 2.5
-            uX = CSng(s3)
-            uY = CSng(s4)
-            g2.FillEllipse(myBrush2, uX, uY, 5, 5)
+            g2.FillEllipse(myBrush2, s3, s4, 5, 5)
 
             myBrush.Dispose()
             myBrush2.Dispose()
