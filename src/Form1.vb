@@ -642,7 +642,7 @@ L_proc:
             datbuf = Mid(R_DATA, InStr(R_DATA, "AZ=") + 3)
             AZ = Mid(datbuf, 1, InStr(datbuf, " ") - 1)
             datbuf = Mid(R_DATA, InStr(R_DATA, "EL=") + 3)
-            EL = Mid(datbuf, 1, InStr(datbuf, Chr(13)) - 1)
+            EL = Mid(datbuf, 1, InStr(datbuf, vbCr) - 1)
         End If
     End Sub
 
@@ -723,7 +723,7 @@ L_proc:
                 End If
 
             End If
-            senddat = "W" & senddat1 & " " & senddat2 & Chr(13)
+            senddat = "W" & senddat1 & " " & senddat2 & vbCr
             dat2hex(senddat, put_data)
             data_put(put_data, res)
             Label5.Text = senddat
@@ -925,7 +925,7 @@ L_proc:
         Dim c_az As Double
         Dim pi As Double
         Dim s_rad As Double
-        Dim s_kirin As Double '半径
+        Dim s_hankei As Double '半径
         Dim myPen As System.Drawing.Pen
         Dim p1 As Single
         Dim p2 As Single
@@ -950,11 +950,11 @@ L_proc:
 
         pi = 4 * System.Math.Atan(1)
 
-        s_kirin = Picture1.Width / 2 / 90 * (90 - c_el)
+        s_hankei = Picture1.Width / 2 / 90 * (90 - c_el)
 
         s_rad = c_az * pi / 180
-        tmp = (s_kirin * System.Math.Sin(s_rad))
-        tmp2 = (s_kirin * System.Math.Cos(s_rad))
+        tmp = (s_hankei * System.Math.Sin(s_rad))
+        tmp2 = (s_hankei * System.Math.Cos(s_rad))
         If c_el >= 0 Then
             myPen = New System.Drawing.Pen(System.Drawing.Color.Lime)
             myPen.Width = 3
@@ -992,7 +992,7 @@ L_proc:
         Dim tmp2 As Double
         Dim pi As Double
         Dim s_rad As Double
-        Dim s_kirin As Double '--------半径
+        Dim s_hankei As Double '--------半径
         Dim s3 As Single
         Dim s4 As Single
 
@@ -1003,10 +1003,10 @@ L_proc:
         ' Text3 and Text4 are drawn whichever target is selected. Val gives 0 for non-numeric
         ' text, so before data arrives the dot sits on the rim at north. A negative elevation is
         ' not drawn.
-        s_kirin = Picture1.Width / 2 / 90 * (90 - Val(Text4.Text))
+        s_hankei = Picture1.Width / 2 / 90 * (90 - Val(Text4.Text))
         s_rad = Val(Text3.Text) * pi / 180
-        tmp = (s_kirin * System.Math.Sin(s_rad))
-        tmp2 = (s_kirin * System.Math.Cos(s_rad))
+        tmp = (s_hankei * System.Math.Sin(s_rad))
+        tmp2 = (s_hankei * System.Math.Cos(s_rad))
         If Val(Text4.Text) >= 0 Then
             myBrush = New System.Drawing.SolidBrush(System.Drawing.Color.White)
 
@@ -1037,7 +1037,7 @@ L_proc:
         Dim tmp2 As Double
         Dim pi As Double
         Dim s_rad As Double
-        Dim s_kirin As Double '半径
+        Dim s_hankei As Double '半径
         Dim s3 As Single
         Dim s4 As Single
 
@@ -1045,10 +1045,10 @@ L_proc:
         'ラジアン計算
         pi = 4 * System.Math.Atan(1)
 
-        s_kirin = Picture1.Width / 2 / 90 * (90 - Val(Text15.Text))
+        s_hankei = Picture1.Width / 2 / 90 * (90 - Val(Text15.Text))
         s_rad = Val(Text14.Text) * pi / 180
-        tmp = (s_kirin * System.Math.Sin(s_rad))
-        tmp2 = (s_kirin * System.Math.Cos(s_rad))
+        tmp = (s_hankei * System.Math.Sin(s_rad))
+        tmp2 = (s_hankei * System.Math.Cos(s_rad))
         If Val(Text15.Text) >= 0 Then
             myBrush = New System.Drawing.SolidBrush(System.Drawing.Color.White)
 
